@@ -15,6 +15,7 @@ Module Module1
             Dim _Str As String
             _Str = "OzanariKeyboardMouse Ver " & X.ToString
             _Str = _Str.Substring(0, _Str.Length - 2) 'Rev表示しない。
+            _FormMain.Text = _Str
 
             Application.Run(_FormMain) ' これでメッセージループが開始する
         Catch ex As Exception
