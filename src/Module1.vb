@@ -10,10 +10,10 @@ Module Module1
 
     Sub Main()
         Try
-            Dim X As Version
-            X = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version
+            Dim _Ver As Version
+            _Ver = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version
             Dim _Str As String
-            _Str = "OzanariKeyboardMouse Ver " & X.ToString
+            _Str = "OzanariKeyboardMouse Ver " & _Ver.ToString
             _Str = _Str.Substring(0, _Str.Length - 2) 'Rev表示しない。
             _FormMain.Text = _Str
 
